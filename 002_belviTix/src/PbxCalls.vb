@@ -4,7 +4,7 @@ Public Class PbxCalls
     Public Sub Main(ByVal Parms As String)
         ' CType throws if the plugin is of another type; if no plugin is returned, ten is Nothing
         ' and the next line fails.
-        Dim ten As HSPI_TEN.HSPI = CType(hs.Plugin("tenWare HS Plugin"), HSPI_TEN.HSPI)
+        Dim ten As HSPI_TEN.HSPI = CType(hs.Plugin("pelroVex HS Plugin"), HSPI_TEN.HSPI)
         Dim iFile As System.Collections.Specialized.StringCollection = ten.Lines
         For Each s As String In iFile
             hs.WriteLog("PbxCalls", s)
