@@ -44,7 +44,7 @@ Class tenBroadcastDeviceStatusChange
         ' Numeric fields encode to the same bytes in UTF-8 and ASCII, which matches the ASCII
         ' decoding in LogBroadcasts.
         Dim bBroadcastMessage() As Byte = System.Text.Encoding.UTF8.GetBytes(pBroadcastMessage)
-        Dim ipep As New System.Net.IPEndPoint(IPAddress.Parse("255.255.255.255"), pUdpPort)
+        Dim ipep As New System.Net.IPEndPoint(IPAddress.Parse(hs.GetINISetting("tenBroadcasts", "IpAddress", "255.255.255.255")), pUdpPort)
         UdpSender.Send(bBroadcastMessage, bBroadcastMessage.Length, ipep)
     End Sub
 

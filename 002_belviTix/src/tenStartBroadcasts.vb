@@ -1,5 +1,5 @@
 Class tenStartBroadcasts
-    Public Sub Main(ByVal Parms() As Object)
+    Public Sub Main(ByVal Parms As Object)
         hs.WriteLog("tenBroadcasts", "tenBroadcastDeviceStatusChange Monitoring Started")
         ' The file and method names must match tenBroadcastDeviceStatusChange.vb and its
         ' tenDeviceStatusChanged sub.

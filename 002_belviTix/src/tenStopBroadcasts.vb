@@ -3,7 +3,7 @@ Class tenStopBroadcasts
     ''' <summary>
     ''' Counterpart of tenStartBroadcasts. Both log under the tenBroadcasts source.
     ''' </summary>
-    Public Sub Main(ByVal Parms() As Object)
+    Public Sub Main(ByVal Parms As Object)
         hs.WriteLog("tenBroadcasts", "tenBroadcastDeviceStatusChange Monitoring Stopped")
         hs.UnRegisterStatusChangeCB("")
     End Sub
