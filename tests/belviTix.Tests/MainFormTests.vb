@@ -12,8 +12,7 @@ Public Class MainFormTests
         Assert.Contains("PbxCalls.vb", files)
         Assert.DoesNotContain("MainForm.vb", files)
         Assert.DoesNotContain("frmWebPort.vb", files)
-        Assert.Equal({"SampleScripts.vb", "MultipleEntryPoints", "BackDoorMotion"},
-                     Run(Function() {f.cboFiles.Text, f.cboClasses.Text, f.cboMethods.Text}))
+        Assert.Equal({"SampleScripts.vb", "MultipleEntryPoints", "BackDoorMotion"}, UI.StartChoice)
         Run(Sub() f.cboFiles.SelectedItem = "PbxCalls.vb")
         Assert.Equal({"PbxCalls", "TwoMethods"}, Run(Function() f.cboClasses.Items.Cast(Of String).ToArray))
         Run(Sub() f.cboClasses.SelectedItem = "TwoMethods")
@@ -151,6 +150,60 @@ Public Class MainFormTests
                 Assert.Equal("localhost", c.txtHsComputer.Text)
                 c.Dispose()
             End Sub)
+    End Sub
+    <Fact>
+    Public Sub FreezeStopsTheEventsListFollowingNewLines()
+        Dim f As MainForm = UI.Main()
+        Run(Sub() f.btnFreeze.PerformClick())
+        Dim selected As Integer = Run(Function() f.lstChanges.SelectedIndex)
+        UI.RunScript("ToggleDevice.vb", "ToggleDevice", "Main", "A2")
+        Assert.Equal({"Scroll", selected.ToString}, Run(Function() {f.btnFreeze.Text, f.lstChanges.SelectedIndex.ToString}))
+        Run(Sub() f.btnFreeze.PerformClick())
+        UI.RunScript("ToggleDevice.vb", "ToggleDevice", "Main", "A2")
+        Assert.Equal(Run(Function() f.lstChanges.Items.Count - 1), Run(Function() f.lstChanges.SelectedIndex))
+    End Sub
+
+    <Fact>
+    Public Sub TheDebugLogSettingsSwitchHomeSeersDebugLogWhichIsDeletedAtConnect()
+        Dim f As MainForm = UI.Main()
+        Dim folder As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Debug")
+        Later(Sub() f.mnuHsLogSettings.PerformClick())
+        Dim d As frmDebugSettings = UI.Dialog(Of frmDebugSettings)()
+        Run(Sub()
+                d.chkEnableDebugLog.Checked = True
+                d.txtDebugLogPath.Text = folder
+                d.Button1.PerformClick()
+            End Sub)
+        Assert.True(UI.WaitFor(Function() hs.DebugMode = 15))
+        Run(Sub() d.Dispose())
+        Run(Sub() hs.WriteLog("test", "into the debug log"))
+        Assert.Contains("into the debug log", IO.File.ReadAllText(IO.Path.Combine(folder, "Debug_Composite.Log")))
+        Run(Sub() f.DeleteDebugLog())
+        Assert.False(IO.File.Exists(IO.Path.Combine(folder, "Debug_Composite.Log")))
+
+        Later(Sub() f.mnuHsLogSettings.PerformClick())
+        d = UI.Dialog(Of frmDebugSettings)()
+        Run(Sub()
+                d.chkEnableDebugLog.Checked = False
+                d.Button1.PerformClick()
+            End Sub)
+        Assert.True(UI.WaitFor(Function() hs.DebugMode = 0))
+        Run(Sub() d.Dispose())
+        Assert.False(Settings.DebugLoggingEnabled)
+    End Sub
+
+    <Fact>
+    Public Sub TheWebPortDialogShowsAndSavesThePort()
+        Dim f As MainForm = UI.Main()
+        Later(Sub() f.SetHomeSeerWebPortToolStripMenuItem.PerformClick())
+        Dim w As frmWebPort = UI.Dialog(Of frmWebPort)()
+        Assert.Equal({"http://localhost:", "80"}, Run(Function() {w.lblPort1.Text, w.txtPort.Text}))
+        Run(Sub()
+                w.txtPort.Text = "8080"
+                w.btnOK.PerformClick()
+            End Sub)
+        Assert.True(UI.WaitFor(Function() Settings.WebServerPort = "8080"))
+        Run(Sub() w.Dispose())
     End Sub
 
 End Class

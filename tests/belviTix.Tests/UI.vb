@@ -1,11 +1,16 @@
+Imports belviTix.HSmodule
+
 ''' <summary>
 ''' Runs belviTix's MainForm once for all tests, on a thread of its own with a message loop, from
-''' no saved settings but the HomeSeer host. Tests act on it through Run, which executes on that
+''' no saved settings (the test command gives Mono an empty XDG_DATA_HOME) but the HomeSeer host
+''' and a last choice. Tests act on it through Run, which executes on that
 ''' thread, and meet its dialogs through Dialog.
 ''' </summary>
 Friend Module UI
     Friend Form As MainForm
     Friend UIThread As Threading.Thread
+    ''' <summary>File, class and method as the form chose them at start.</summary>
+    Friend StartChoice() As String
     ''' <summary>A control of the form's thread, to reach it once the form is gone.</summary>
     Friend Waker As Control
 
@@ -17,8 +22,6 @@ Friend Module UI
         If Form IsNot Nothing Then Return Form
         Dim t As New Threading.Thread(
             Sub()
-                Settings.Reset()
-                Settings.Triggers = Nothing
                 Settings.HsComputer = "localhost"
                 Settings.LastFile = "SampleScripts.vb"
                 Settings.LastClass = "MultipleEntryPoints"
@@ -34,6 +37,7 @@ Friend Module UI
         t.Start()
         UIThread = t
         Assert.True(WaitFor(Function() Form IsNot Nothing AndAlso Form.IsHandleCreated AndAlso Run(Function() Form.lblConnected.Text = "Connected"), 30))
+        StartChoice = Run(Function() {Form.cboFiles.Text, Form.cboClasses.Text, Form.cboMethods.Text})
         Return Form
     End Function
 
@@ -111,9 +115,14 @@ Public Class BelviTixCollection
     ''' <summary>Closes belviTix after the last test, as a user would, and waits for it to end.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
         If UI.Form Is Nothing Then Exit Sub
+        Dim server As Scheduler.hsapplication = hs
         UI.Run(Sub() UI.Form.Close())
-        Do Until UI.UIThread.Join(200)
+        For i As Integer = 1 To 50
+            If UI.UIThread.Join(200) Then Exit For
             UI.Waker.BeginInvoke(New Action(AddressOf Application.ExitThread))
-        Loop
+        Next
+        Assert.Null(hsinterface)
+        Assert.Equal(0, server.DebugMode)
+        Assert.Null(server.Plugin("pelroVex HS Plugin"))
     End Sub
 End Class
