@@ -18,6 +18,8 @@ Namespace Scheduler
         Private StatusScript As String = ""
         Private StatusMethod As String = ""
         Private NextEventRef As Integer = 1
+        ''' <summary>X10 commands by their code: 2 On, 3 Off, 4 Dim, 5 Bright.</summary>
+        Private Shared ReadOnly X10Commands() As String = {"", "", "ON", "OFF", "DIM", "BRIGHT"}
 
         Public DebugMode As Integer = 0
 
@@ -235,8 +237,8 @@ Namespace Scheduler
         ''' </summary>
         Public Sub ExecX10(ByVal Code As String, ByVal Command As String, Optional ByVal DimLevel As Integer = 0,
                            Optional ByVal Data2 As Integer = 0, Optional ByVal Wait As Boolean = False)
-            Dim cmd As Integer = Array.IndexOf(New String() {"", "", "ON", "OFF", "DIM", "BRIGHT"}, Command.Trim.ToUpper)
-            If cmd < 0 Then cmd = 17
+            Dim cmd As Integer = Array.IndexOf(X10Commands, Command.Trim.ToUpper)
+            If cmd < 2 Then cmd = 17
             Dim hc As String = CStr(Code).Trim.Substring(0, 1)
             For Each unit As String In CStr(Code).Trim.Substring(1).Split("+"c)
                 Dim dv As DeviceClass = FindByCode(hc & unit)
@@ -364,7 +366,7 @@ Namespace Scheduler
             For Each action As Object() In ev.Actions.ToArray
                 Dim dv As DeviceClass = GetDeviceByRef(CInt(action(0)))
                 If dv Is Nothing Then Continue For
-                If Array.IndexOf(New String() {"ON", "OFF", "DIM", "BRIGHT"}, CStr(action(1)).ToUpper) >= 0 Then ExecX10(dv.hc & dv.dc, CStr(action(1)))
+                If Array.IndexOf(X10Commands, CStr(action(1)).Trim.ToUpper) >= 2 Then ExecX10(dv.hc & dv.dc, CStr(action(1)))
                 If action(2) IsNot Nothing Then SetDeviceValue(dv.hc & dv.dc, CDbl(action(2)))
             Next
         End Sub
