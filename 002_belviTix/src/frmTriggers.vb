@@ -138,8 +138,10 @@ Public Class frmTriggers
             Me.txtParms.Text = SelectedRow.Cells("Parms").Value.ToString
 
             ' The fields are filled first so the removed trigger can be edited and added again
-            ' with Add Trigger.
-            Me.grdTriggers.Rows.Remove(SelectedRow)
+            ' with Add Trigger. The trigger leaves the list itself, and the grid is rebound as in Add.
+            HSmodule.Triggers.Remove(CType(SelectedRow.DataBoundItem, TriggerData))
+            Me.grdTriggers.DataSource = Nothing
+            Me.grdTriggers.DataSource = HSmodule.Triggers
 
         Next
     End Sub

@@ -57,13 +57,20 @@ Public Class MainFormTests
         Later(Sub() f.btnTriggers.PerformClick())
         Dim d As frmTriggers = UI.Dialog(Of frmTriggers)()
         Run(Sub()
+                d.txtDevice.Text = "u1"
+                d.cboFile.SelectedItem = "ToggleDevice.vb"
+                d.btnAdd.PerformClick()
                 d.txtDevice.Text = "a1"
                 d.cboFile.SelectedItem = "SampleScripts.vb"
                 d.cboScript.SelectedItem = "SaveDeviceStatusIntoDeviceString"
                 d.txtParms.Text = "A1"
                 d.btnAdd.PerformClick()
-                d.btnClose.PerformClick()
+                d.grdTriggers.ClearSelection()
+                d.grdTriggers.Rows(0).Selected = True
+                d.Button1.PerformClick()
             End Sub)
+        Assert.Equal("u1", Run(Function() d.txtDevice.Text))
+        Run(Sub() d.btnClose.PerformClick())
         Assert.True(UI.WaitFor(Function() Settings.Triggers IsNot Nothing AndAlso Settings.Triggers.Count = 1))
         Run(Sub() d.Dispose())
         Assert.Equal(Join({"a1", "Status Change", "SampleScripts.vb", "SaveDeviceStatusIntoDeviceString", "Main", "A1"}, sep),
