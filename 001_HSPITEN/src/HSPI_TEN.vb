@@ -34,7 +34,7 @@ Public Class HSPI
     Public LastX10Device As String = ""
     Private EnableLogging As Boolean = False
 
-    Private EventHandlers As New ArrayList
+    Private EventHandlers As ArrayList = ArrayList.Synchronized(New ArrayList)
 
     Public Const IFACE_NAME As String = "pelroVex HS Plugin"
 
@@ -68,7 +68,9 @@ Public Class HSPI
         RaiseEvent(ByVal sender As Object, ByVal e As HSPI_TENeventargs)
             Dim handler As deltenEvent
             Dim invalidHandler As deltenEvent = Nothing
-            For Each handler In EventHandlers
+            ' A copy is walked, so a handler added or removed on another thread meanwhile does
+            ' not end the loop.
+            For Each handler In EventHandlers.ToArray
                 If handler IsNot Nothing Then
                     ' A handler that throws is logged and does not stop the remaining handlers
                     ' from being called.
@@ -81,8 +83,8 @@ Public Class HSPI
                 End If
             Next
 
-            ' Removal waits until the loop ends because changing an ArrayList while For Each
-            ' walks it throws. Only the handler recorded last is removed per raise.
+            ' Removal waits until the loop ends. Only the handler recorded last is removed per
+            ' raise.
             If invalidHandler IsNot Nothing Then
                 EventHandlers.Remove(invalidHandler)
                 Homeseer.WriteLog(IFACE_NAME, "tenEvent.RaiseEvent invalid handler removed")
@@ -167,8 +169,9 @@ Public Class HSPI
             ComPort = port
             Homeseer.WriteLog(IFACE_NAME, "InitX10 ComPort:" & ComPort.ToString)
             InitCommon()
-            ' This is set only after InitCommon returns, so a failed start leaves it False and
-            ' the next InitIO tries again.
+            ' This is set only after InitCommon returns with the port open, so a failed start
+            ' leaves it False, InitIO returns its error and the next InitIO tries again.
+            If Not SerialPort1.IsOpen Then Throw New IOException("COM" & ComPort.ToString & " is not open")
             gX10Enabled = True
 
             InitIO = ""

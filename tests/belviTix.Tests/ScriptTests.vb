@@ -58,6 +58,7 @@ Public Class ScriptTests
         Run(Sub() hs.ExecX10("K3", "Dim", 40, 0, False))
         RemoveHandler plugin.tenEvent, handler
         Assert.Equal({"3:K3,4,40,0", "1:K3"}, got)
+        Assert.False(plugin.gX10Enabled)
     End Sub
 
     <Fact>
