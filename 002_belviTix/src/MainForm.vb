@@ -302,8 +302,8 @@ Public Class MainForm
 
     Friend Sub DeleteDebugLog()
         Dim s As String = My.Settings.DebugLogPath
-        ' DebugLogPath must be non-empty, or Substring(-1) throws.
-        If s.Substring(s.Length - 1, 1) <> "\" Then
+        ' An empty DebugLogPath stays empty and is reported as not found.
+        If s.Length > 0 AndAlso s.Substring(s.Length - 1, 1) <> "\" Then
             s = s & "\"
         End If
 
@@ -356,6 +356,9 @@ Public Class MainForm
                         Or (tg.Condition.toupper = "VALUE CHANGE" And evt = 1024) Then
                             If Scripts.ContainsKey(tg.Script & "." & tg.Method) Then
                                 sd = Scripts(tg.Script & "." & tg.Method)
+                                ' A copy per trigger, so two queued runs of one method keep
+                                ' their own parameters.
+                                sd = New ScriptData(sd.Filename, sd.ClassName, sd.MethodName, sd.oType)
                                 sd.Parms = tg.Parms
 
                                 ' The queue is locked on both enqueue and dequeue. Scripts run
@@ -608,9 +611,12 @@ Public Class MainForm
         Me.Close()
     End Sub
     Private Sub ExitbelviTix()
-        hs.WriteLog("belviTix", "belviTix Closing")
-        ' Resets the server's debug mode that this program may have set to 15.
-        hs.DebugMode = 0
+        ' hs is Nothing when the connection failed at startup.
+        If Not IsNothing(hs) Then
+            hs.WriteLog("belviTix", "belviTix Closing")
+            ' Resets the server's debug mode that this program may have set to 15.
+            hs.DebugMode = 0
+        End If
         If Not IsNothing(hsinterface) Then
             hsinterface.Disconnect()
             hsinterface = Nothing
@@ -868,7 +874,7 @@ Public Class MainForm
     ''' </summary>
     Private Sub btnDebugLogs_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDebugLogs.Click
         Dim s As String = My.Settings.DebugLogPath
-        If s.Substring(s.Length - 1, 1) <> "\" Then
+        If s.Length > 0 AndAlso s.Substring(s.Length - 1, 1) <> "\" Then
             s = s & "\"
         End If
 
@@ -911,6 +917,7 @@ Public Class MainForm
 
         e.Graphics.DrawString(lstHomeseerLog.Items(e.Index).ToString(), fnt, _
          br, e.Bounds.X, e.Bounds.Y)
+        If fnt IsNot e.Font Then fnt.Dispose()
 
     End Sub
 

@@ -20,12 +20,12 @@ Public Class frmConnection
 
     Private Sub txtHsPort_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtHsPort.TextChanged
         If txtHsPort.Text.Length > 0 Then
-            Dim LastChar As String = txtHsPort.Text.Substring(txtHsPort.Text.Length - 1, 1)
-            ' Codes 48 to 57 are the digits 0 to 9. Setting Text below raises TextChanged again,
-            ' which then rechecks the new last character.
-            If Asc(LastChar) < 48 Or Asc(LastChar) > 57 Then
+            ' The first character that is not a digit 0 to 9, wherever it was typed or pasted.
+            ' Setting Text below raises TextChanged again, which then looks for the next one.
+            Dim BadChar As Integer = Array.FindIndex(txtHsPort.Text.ToCharArray, Function(c) c < "0"c Or c > "9"c)
+            If BadChar >= 0 Then
                 Beep()
-                txtHsPort.Text = txtHsPort.Text.Substring(0, txtHsPort.Text.Length - 1)
+                txtHsPort.Text = txtHsPort.Text.Remove(BadChar, 1)
             End If
         End If
     End Sub

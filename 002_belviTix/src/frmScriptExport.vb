@@ -19,6 +19,8 @@ Public Class frmScriptExport
     End Sub
 
     Private Sub clbScripts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles clbScripts.SelectedIndexChanged
+        ' Clearing the list for another file leaves no selection.
+        If clbScripts.SelectedIndex < 0 Then Exit Sub
         Dim sScriptName As String = clbScripts.Items(clbScripts.SelectedIndex).ToString
         Dim sScriptLine As String
 
@@ -61,8 +63,9 @@ Public Class frmScriptExport
         Dim sExportText As String
 
         ' File paths are built by plain concatenation, so the folder must end in a backslash;
-        ' "C:\Scripts" becomes "C:\Scripts\".
-        If txtExportDirectory.Text.Substring(txtExportDirectory.Text.Length - 1) <> "\" Then
+        ' "C:\Scripts" becomes "C:\Scripts\". An empty folder stays empty: the files go to the
+        ' current folder.
+        If txtExportDirectory.Text.Length > 0 AndAlso txtExportDirectory.Text.Substring(txtExportDirectory.Text.Length - 1) <> "\" Then
             txtExportDirectory.Text = txtExportDirectory.Text & "\"
         End If
 
@@ -77,6 +80,9 @@ Public Class frmScriptExport
             If clbScripts.GetItemChecked(iIdx) = True Then
                 bAnySelected = True
                 sScriptName = clbScripts.Items(iIdx).ToString
+                ' Sized to this script first, so a script with no lines writes none from an earlier
+                ' one.
+                ReDim sSelected(HSmodule.Exports(sScriptName).Count - 1)
                 For iLine = 0 To HSmodule.Exports(sScriptName).Count - 1
                     ' Each ReDim gives the array an upper bound of iLine, so a 3-line script
                     ' leaves sSelected(0..2) and no lines from a longer earlier script are

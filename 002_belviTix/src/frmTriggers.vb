@@ -84,7 +84,9 @@ Public Class frmTriggers
     Private Sub btnAdd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnAdd.Click
         Dim NewTrigger As TriggerData
 
-        ' Each combo needs a selection, because an index of -1 would throw here.
+        ' Each combo needs a selection, because an index of -1 would throw here. Typed text leaves
+        ' none, and then nothing is added.
+        If cboFile.SelectedIndex < 0 Or cboScript.SelectedIndex < 0 Or cboMethod.SelectedIndex < 0 Then Exit Sub
         NewTrigger = New TriggerData(Me.txtDevice.Text, CStr(Me.cboCondition.Items.Item(cboCondition.SelectedIndex)), _
                                      CStr(Me.cboFile.Items.Item(cboFile.SelectedIndex)), CStr(Me.cboScript.Items.Item(cboScript.SelectedIndex)), _
                                      CStr(Me.cboMethod.Items.Item(cboMethod.SelectedIndex)), Me.txtParms.Text)

@@ -46,6 +46,7 @@ Class tenBroadcastDeviceStatusChange
         Dim bBroadcastMessage() As Byte = System.Text.Encoding.UTF8.GetBytes(pBroadcastMessage)
         Dim ipep As New System.Net.IPEndPoint(IPAddress.Parse(hs.GetINISetting("tenBroadcasts", "IpAddress", "255.255.255.255")), pUdpPort)
         UdpSender.Send(bBroadcastMessage, bBroadcastMessage.Length, ipep)
+        UdpSender.Close()
     End Sub
 
 End Class

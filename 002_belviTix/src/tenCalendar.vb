@@ -79,7 +79,7 @@ Class tenCalendar
         If Days.Length < 1 Then
             Days = "7"
         End If
-        If Long.Parse(Days) < 1 Or Long.Parse(Days) > 1000 Then
+        If Not Long.TryParse(Days, Nothing) OrElse Long.Parse(Days) < 1 Or Long.Parse(Days) > 1000 Then
             WriteOutput(Device, "Invalid 'days' parameter.  Must be 0 to 1000<br />" & ParameterList)
             Exit Sub
         End If
@@ -214,7 +214,7 @@ Class tenCalendar
                 SB.Append(Format(D, "MM/dd/yy"))
                 SB.Append(") ")
             End If
-            SB.Append(Parts(2))
+            SB.Append(System.Net.WebUtility.HtmlEncode(Parts(2)))
             SB.Append("</td>")
             SB.Append("</tr>")
         Next

@@ -65,13 +65,17 @@ Public Class MainFormTests
                 d.cboScript.SelectedItem = "SaveDeviceStatusIntoDeviceString"
                 d.txtParms.Text = "A1"
                 d.btnAdd.PerformClick()
+                d.txtParms.Text = "A2"
+                d.btnAdd.PerformClick()
+                d.cboMethod.SelectedIndex = -1
+                d.btnAdd.PerformClick()
                 d.grdTriggers.ClearSelection()
                 d.grdTriggers.Rows(0).Selected = True
                 d.Button1.PerformClick()
             End Sub)
         Assert.Equal("u1", Run(Function() d.txtDevice.Text))
         Run(Sub() d.btnClose.PerformClick())
-        Assert.True(UI.WaitFor(Function() Settings.Triggers IsNot Nothing AndAlso Settings.Triggers.Count = 1))
+        Assert.True(UI.WaitFor(Function() Settings.Triggers IsNot Nothing AndAlso Settings.Triggers.Count = 2))
         Run(Sub() d.Dispose())
         Assert.Equal(Join({"a1", "Status Change", "SampleScripts.vb", "SaveDeviceStatusIntoDeviceString", "Main", "A1"}, sep),
                      Settings.Triggers(0))
@@ -83,6 +87,7 @@ Public Class MainFormTests
             End Sub)
         Assert.Equal("Main", Triggers(0).Method)
         Assert.True(UI.WaitFor(Function() UI.Items(f.lstChanges).Any(Function(l) l.Contains("(A1) New DeviceString=ON"))))
+        Assert.True(UI.WaitFor(Function() UI.Items(f.lstChanges).Any(Function(l) l.Contains("(A2) New DeviceString="))))
         Run(Sub() f.chkTriggers.Checked = False)
     End Sub
 
@@ -92,7 +97,8 @@ Public Class MainFormTests
         Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "belviTixExport")
         IO.Directory.CreateDirectory(folder)
         IO.File.Delete(IO.Path.Combine(folder, "ToggleDevice.vb"))
-        Dim closed, exported As Boolean
+        Dim closed As Boolean
+        Dim exported As Integer = 0
         Later(Sub()
                   f.ExportScriptsToolStripMenuItem.PerformClick()
                   closed = True
@@ -101,13 +107,20 @@ Public Class MainFormTests
         Assert.True(UI.WaitFor(Function() Run(Function() x.clbScripts.Items.Count > 0)))
         Later(Sub()
                   x.cboFiles.SelectedItem = "ToggleDevice.vb"
-                  x.txtExportDirectory.Text = folder
+                  x.txtExportDirectory.Text = ""
                   x.clbScripts.SetItemChecked(0, True)
                   x.btnExportScripts.PerformClick()
-                  exported = True
+                  exported = 1
+                  x.txtExportDirectory.Text = folder
+                  x.btnExportScripts.PerformClick()
+                  exported = 2
               End Sub)
         UI.CloseMessageBox(x)
-        Assert.True(UI.WaitFor(Function() exported))
+        Assert.True(UI.WaitFor(Function() exported = 1))
+        Assert.True(IO.File.Exists("ToggleDevice.vb"))
+        IO.File.Delete("ToggleDevice.vb")
+        UI.CloseMessageBox(x)
+        Assert.True(UI.WaitFor(Function() exported = 2))
         Run(Sub() x.Close())
         Assert.True(UI.WaitFor(Function() closed))
         Run(Sub() x.Dispose())
@@ -125,6 +138,8 @@ Public Class MainFormTests
         AddHandler f.FormClosing, keepOpen
         Try
             Settings.HsComputer = "homeseer.example"
+            hs = Nothing
+            hsp = Nothing
             Later(Sub()
                       GetType(MainForm).GetMethod("ConnectToHomeseer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing)
                       returned = True
@@ -134,6 +149,8 @@ Public Class MainFormTests
             Assert.Equal("Connection Failed", Run(Function() f.lblConnected.Text))
             Assert.Null(hsinterface)
             Run(Sub() c.Close())
+            Assert.True(UI.WaitFor(Function() returned))
+            Run(Sub() GetType(MainForm).GetMethod("ExitbelviTix", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f, Nothing))
         Finally
             UI.WaitFor(Function() returned)
             RemoveHandler f.FormClosing, keepOpen
@@ -187,6 +204,16 @@ Public Class MainFormTests
         Assert.Contains("into the debug log", IO.File.ReadAllText(IO.Path.Combine(folder, "Debug_Composite.Log")))
         Run(Sub() f.DeleteDebugLog())
         Assert.False(IO.File.Exists(IO.Path.Combine(folder, "Debug_Composite.Log")))
+
+        Later(Sub() f.mnuHsLogSettings.PerformClick())
+        d = UI.Dialog(Of frmDebugSettings)()
+        Run(Sub()
+                d.txtDebugLogPath.Text = ""
+                d.Button1.PerformClick()
+                f.DeleteDebugLog()
+            End Sub)
+        Assert.EndsWith("Debug Log Directory Not Found: ", UI.Items(f.lstLog).Last)
+        Run(Sub() d.Dispose())
 
         Later(Sub() f.mnuHsLogSettings.PerformClick())
         d = UI.Dialog(Of frmDebugSettings)()

@@ -102,7 +102,7 @@ Public Class ScriptTests
         Try
             server.StandardOutput.ReadLine()
             Dim table As String = Calendar("Main.12152026.7.z10")
-            Assert.Matches("Dentist.*Haircut.*Office party.*\(End=12/22/26\) Ski trip</td></tr></table>", table)
+            Assert.Matches("Dentist.*Haircut.*Office party \(Tom &amp; Ann\).*\(End=12/22/26\) Ski trip</td></tr></table>", table)
             Assert.DoesNotContain("Lunch", table)
             Assert.DoesNotContain("Car service", table)
             Assert.DoesNotContain("Standup", table)
