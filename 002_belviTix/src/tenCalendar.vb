@@ -79,7 +79,7 @@ Class tenCalendar
         If Days.Length < 1 Then
             Days = "7"
         End If
-        If Not Long.TryParse(Days, Nothing) OrElse Long.Parse(Days) < 1 Or Long.Parse(Days) > 1000 Then
+        If Not Long.TryParse(Days, Nothing) OrElse (Long.Parse(Days) < 1 Or Long.Parse(Days) > 1000) Then
             WriteOutput(Device, "Invalid 'days' parameter.  Must be 0 to 1000<br />" & ParameterList)
             Exit Sub
         End If
