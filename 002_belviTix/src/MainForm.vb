@@ -97,7 +97,7 @@ Public Class MainForm
             If fi.Extension.ToUpper = ".VB" Then
 
                 ii = Array.IndexOf(sf.ToArray, fi.Name.ToUpper)
-                If Array.IndexOf(sf.ToArray, fi.Name.ToUpper) = -1 Then
+                If ii = -1 Then
 
                     cboFiles.Items.Add(fi.Name)
                     GetClasses(fi.FullName)
@@ -147,13 +147,13 @@ Public Class MainForm
     Friend Sub GetClasses(ByVal fn As String)
 
         Dim cn As String
-        Dim sr As Specialized.StringCollection
+        Dim lstLines As Specialized.StringCollection
         Dim lstImports As New Specialized.StringCollection
         Dim s As String
 
-        Dim oSW As System.IO.StreamReader = System.IO.File.OpenText(fn)
-        Do While Not oSW.EndOfStream
-            s = oSW.ReadLine()
+        Dim oSR As System.IO.StreamReader = System.IO.File.OpenText(fn)
+        Do While Not oSR.EndOfStream
+            s = oSR.ReadLine()
 
             ' The length guard keeps Substring(0, 7) from throwing on short lines.
             If s.Trim.ToUpper.Length > 6 Then
@@ -165,35 +165,35 @@ Public Class MainForm
 
             If s.Trim.ToUpper.Contains("CLASS ") Then
 
-                sr = New Specialized.StringCollection
+                lstLines = New Specialized.StringCollection
 
                 ' The name is the text after the first "CLASS" plus its following space. "Public
                 ' Class Lights" gives "Lights", but anything after the name on that line is kept
                 ' too.
                 cn = s.Substring(s.ToUpper.IndexOf("CLASS") + 6).Trim
                 Do
-                    s = oSW.ReadLine()
+                    s = oSR.ReadLine()
                     If s.Trim.ToUpper.Contains("END CLASS") Then
                         Exit Do
                     End If
 
-                    sr.Add(s)
+                    lstLines.Add(s)
                 Loop
 
                 ' Only Imports lines seen before this class are prepended. Inserting each at index
                 ' 0 puts them in reverse order.
                 For Each si As String In lstImports
-                    sr.Insert(0, si)
+                    lstLines.Insert(0, si)
                 Next
 
-                Exports.Add(cn, sr)
+                Exports.Add(cn, lstLines)
                 GetMethods(fn, cn)
             End If
 
         Loop
 
-        oSW.Close()
-        oSW = Nothing
+        oSR.Close()
+        oSR = Nothing
 
     End Sub
 
@@ -552,7 +552,7 @@ Public Class MainForm
         Dim t As Type = sd.oType
 
 
-        Dim uninst = Activator.CreateInstance(t)
+        Dim instance = Activator.CreateInstance(t)
         Dim parms(0) As Object
         parms(0) = pParms
 
@@ -567,7 +567,7 @@ Public Class MainForm
                            Reflection.BindingFlags.Public Or
                            Reflection.BindingFlags.IgnoreCase,
                            Nothing,
-                           uninst,
+                           instance,
                            parms)
 
         Catch e As Exception
@@ -629,7 +629,7 @@ Public Class MainForm
         End If
     End Sub
 
-    Private Sub ExportScriptsToolStripMenuItem_Click_1(ByVal sender As Object, ByVal e As EventArgs) Handles ExportScriptsToolStripMenuItem.Click
+    Private Sub ExportScriptsToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ExportScriptsToolStripMenuItem.Click
         Dim s As String
         Dim x As New frmScriptExport
         For Each s In cboFiles.Items
@@ -683,7 +683,7 @@ Public Class MainForm
     ''' Restores the saved parameters for the chosen method, or leaves the box empty when none are
     ''' saved.
     ''' </summary>
-    Private Sub cboScripts_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMethods.SelectedIndexChanged
+    Private Sub cboMethods_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMethods.SelectedIndexChanged
         Dim s As String
         Dim m As String
 
@@ -817,8 +817,8 @@ Public Class MainForm
 
         frm.txtPort.Text = My.Settings.WebServerPort
         frm.lblPort1.Text = "http://" & My.Settings.HsComputer & ":"
-        frm.txtPort.Left = frm.lblPort1.Right + 0
-        frm.lblPort2.Left = frm.txtPort.Right + 0
+        frm.txtPort.Left = frm.lblPort1.Right
+        frm.lblPort2.Left = frm.txtPort.Right
 
         frm.ShowDialog()
         My.Settings.WebServerPort = frm.txtPort.Text
