@@ -31,7 +31,7 @@ Public Class frmScriptExport
         Next
     End Sub
 
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAll.Click
+    Private Sub btnClearAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClearAll.Click
         Dim i As Integer
 
         For i = 0 To clbScripts.Items.Count - 1
@@ -109,28 +109,28 @@ Public Class frmScriptExport
     End Sub
 
     Private Sub cboFiles_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboFiles.SelectedIndexChanged
-        Dim sClass As String
+        Dim sScriptFile As String
         Dim sFilename As String
         Dim sClassName As String
         Dim vScriptData As ScriptData
-        Dim sFound As Boolean
+        Dim bFound As Boolean
 
         clbScripts.Items.Clear()
         sFilename = CStr(cboFiles.Items(cboFiles.SelectedIndex))
         For Each vScriptData In HSmodule.Scripts.Values
-            sClass = Path.GetFileName(vScriptData.Filename)
+            sScriptFile = Path.GetFileName(vScriptData.Filename)
             ' Only the file name is compared, so entries with the same name in different folders
             ' all match.
-            If sClass = sFilename Then
-                sFound = False
+            If sScriptFile = sFilename Then
+                bFound = False
                 ' A class name is added only once, even when several Scripts entries share it.
                 For Each sClassName In clbScripts.Items
                     If sClassName = vScriptData.ClassName Then
-                        sFound = True
+                        bFound = True
                         Exit For
                     End If
                 Next
-                If Not sFound Then
+                If Not bFound Then
                     clbScripts.Items.Add(vScriptData.ClassName)
                 End If
             End If

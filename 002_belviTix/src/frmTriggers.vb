@@ -1,5 +1,5 @@
 Public Class frmTriggers
-    Private Sub DataGridView1_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdTriggers.CellContentClick
+    Private Sub grdTriggers_CellContentClick(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles grdTriggers.CellContentClick
 
     End Sub
 
