@@ -19,7 +19,7 @@ Module HSmodule
     ''' <summary>
     ''' A one-character String made from code 182 of the current ANSI code page.
     ''' </summary>
-    Friend sep As String = CStr(Chr(182))
+    Friend sep As String = Chr(182)
     ''' <summary>
     ''' Pending runs come out in the order they were queued; Queue(Of T) does no locking of its own.
     ''' </summary>

@@ -5,8 +5,8 @@ Public Class PbxCalls
         ' CType throws if the plugin is of another type; if no plugin is returned, ten is Nothing
         ' and the next line fails.
         Dim ten As HSPI_TEN.HSPI = CType(hs.Plugin("pelroVex HS Plugin"), HSPI_TEN.HSPI)
-        Dim iFile As System.Collections.Specialized.StringCollection = ten.Lines
-        For Each s As String In iFile
+        Dim PbxLines As System.Collections.Specialized.StringCollection = ten.Lines
+        For Each s As String In PbxLines
             hs.WriteLog("PbxCalls", s)
         Next
     End Sub

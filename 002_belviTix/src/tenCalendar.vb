@@ -9,10 +9,7 @@ Class tenCalendar
         Dim SelectedFolder As String
         Dim ParameterList As String
         Dim S As String
-        Dim S2 As String
-        Dim msg As String
         Dim Parts(4) As String
-        Dim FromString As String = ""
 
         Dim DateString As String
         Dim Days As String
@@ -106,7 +103,6 @@ Class tenCalendar
         Dim RemotingConnection As String = "tcp://" & hs.GetINISetting("tenOutlookServer", "IpAddress", "192.168.1.1", "tenHsOutlookCalendar.ini").Trim & ":7373/tenRemoting"
         Dim Calendar As ArrayList
         Dim S As String
-        Dim FromDate As Date
 
         Try
             ' Activator.GetObject only builds a proxy and makes no connection. An unreachable
@@ -134,8 +130,7 @@ Class tenCalendar
         End Try
 
         Try
-            FromDate = StartDate
-            Calendar = tenAppts.GetAppointments(Folder, FromDate, NumberOfDays)
+            Calendar = tenAppts.GetAppointments(Folder, StartDate, NumberOfDays)
             tenAppts = Nothing
         Catch ex As Exception
             S = "tenOutlookServer.GetAppointments Failure</br />" &
@@ -156,7 +151,6 @@ Class tenCalendar
     ''' </summary>
     Private Function BuildTable(ByVal Calendar As ArrayList) As String
         Dim S As String
-        Dim fstring As String
         Dim Parts() As String
         Dim dstring As String = ""
         Dim AllDayEvent As Boolean
