@@ -170,7 +170,7 @@ Namespace Scheduler
         End Property
 
         Private Function FindByCode(ByVal Code As String) As DeviceClass
-            Return Devices.Find(Function(d) String.Equals(d.hc & d.dc, CStr(Code).Trim, StringComparison.OrdinalIgnoreCase))
+            Return Devices.Find(Function(d) String.Equals(d.hc & d.dc, Code.Trim, StringComparison.OrdinalIgnoreCase))
         End Function
 
         Private Function FindByName(ByVal DeviceName As String) As DeviceClass
@@ -239,8 +239,8 @@ Namespace Scheduler
                            Optional ByVal Data2 As Integer = 0, Optional ByVal Wait As Boolean = False)
             Dim cmd As Integer = Array.IndexOf(X10Commands, Command.Trim.ToUpper)
             If cmd < 2 Then cmd = 17
-            Dim hc As String = CStr(Code).Trim.Substring(0, 1)
-            For Each unit As String In CStr(Code).Trim.Substring(1).Split("+"c)
+            Dim hc As String = Code.Trim.Substring(0, 1)
+            For Each unit As String In Code.Trim.Substring(1).Split("+"c)
                 Dim dv As DeviceClass = FindByCode(hc & unit)
                 If dv Is Nothing Then
                     WriteLog("Error", "ExecX10: no device " & hc & unit)
